@@ -102,7 +102,7 @@ Public Class frmCTLex
         Dim newProcess() As System.Diagnostics.Process
         newProcess = System.Diagnostics.Process.GetProcessesByName(thisProcess)
         If (newProcess.GetUpperBound(0) > 0) Then
-            MessageBox.Show(My.Resources.hl)
+            MessageBox.Show(My.Resources.AlreadyStarted)
             Me.Close()
             Exit Sub
         End If
@@ -122,7 +122,7 @@ Public Class frmCTLex
             LoadPlugIn(defaultDeviceName)
 
         Catch ex As Exception
-            MsgBox(My.Resources.ht)
+            MsgBox(My.Resources.PlugNotRead)
             Me.BackColor = Color.Yellow
         End Try
 
@@ -352,7 +352,7 @@ Public Class frmCTLex
             Me.TopMost = True
             Me.isOpen = True
         Catch ex As Exception
-            MsgBox(My.Resources.ho)
+            MsgBox(My.Resources.CouldNotOpend)
         End Try
     End Sub
 
@@ -361,7 +361,7 @@ Public Class frmCTLex
     '********************************************************
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
         Try
-            Me.fileName = GetNonamePath()
+            Me.fileName = modGlobals.GetNonamePath()
 
             'オブジェクトの獲得
             OpenObjApp()
@@ -409,7 +409,7 @@ Public Class frmCTLex
             Me.isOpen = True
 
         Catch ex As Exception
-            MsgBox(My.Resources.ho)
+            MsgBox(My.Resources.CouldNotOpend)
         End Try
         Me.lbFileName.Text = System.IO.Path.GetFileNameWithoutExtension(Me.fileName)
     End Sub
@@ -556,7 +556,7 @@ Public Class frmCTLex
     'クリア
     '********************************************************
     Private Sub btnClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClear.Click
-        Dim rssl As DialogResult = MessageBox.Show(My.Resources.hm, My.Resources.hn, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+        Dim rssl As DialogResult = MessageBox.Show(My.Resources.AscClearData, My.Resources.Confirmation, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
         If (rssl = DialogResult.No) Then
             Exit Sub
@@ -621,7 +621,7 @@ Public Class frmCTLex
             Me.Invoke(dlg)
         Else
             If (Me.fReachLimit = True) Then
-                MsgBox(My.Resources.hp)
+                MsgBox(My.Resources.Free15minutes)
                 Exit Sub
             End If
 
@@ -705,7 +705,7 @@ Public Class frmCTLex
             '無限ループでない
             If Not WriteSettings.endless Then
                 If (WriteSettings.count >= WriteSettings.cols * WriteSettings.rows) Then
-                    MsgBox(My.Resources.hq)
+                    MsgBox(My.Resources.InputCompleted)
                     WriteSettings.count = 0
                 End If
             End If

@@ -67,7 +67,7 @@ Public Module modGlobals
 
         ' On a missing file plgDevice is left as it was.
         If IO.File.Exists(sTargetFileName) = False Then
-            MsgBox(My.Resources.hr)
+            MsgBox(My.Resources.NoPlugIn)
             Exit Sub
         End If
 
@@ -87,13 +87,13 @@ Public Module modGlobals
                 End If
             Next
             If plgDevice Is Nothing = True Then
-                MsgBox(My.Resources.hs)
+                MsgBox(My.Resources.NotCompatiblePlugin)
                 Exit Sub
             End If
 
         Catch ex As Exception
             plgDevice = Nothing
-            MsgBox(My.Resources.hs)
+            MsgBox(My.Resources.NotCompatiblePlugin)
         End Try
     End Sub
     '/**************************************************************************************

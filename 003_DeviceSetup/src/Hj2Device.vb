@@ -557,7 +557,7 @@ Public Class Hj2Device
     End Sub
 
 
-    Public Function isRegistered() As Boolean
+    Public Function isRegistered() As Boolean Implements plg_CTLex.IPlugin.isRegistered
         Dim ret As Boolean = False
         ' Any decryption error counts as unregistered.
         If HJ2Info.registered <> "" Then

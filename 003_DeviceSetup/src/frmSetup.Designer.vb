@@ -264,6 +264,7 @@ Partial Class frmSetup
         'SecondsUpDown
         '
         Me.SecondsUpDown.Location = New System.Drawing.Point(171, 103)
+        Me.SecondsUpDown.Maximum = New Decimal(New Integer() {59, 0, 0, 0})
         Me.SecondsUpDown.Name = "numS"
         Me.SecondsUpDown.Size = New System.Drawing.Size(42, 23)
         Me.SecondsUpDown.TabIndex = 26
@@ -271,6 +272,7 @@ Partial Class frmSetup
         'MinutesUpDown
         '
         Me.MinutesUpDown.Location = New System.Drawing.Point(124, 103)
+        Me.MinutesUpDown.Maximum = New Decimal(New Integer() {59, 0, 0, 0})
         Me.MinutesUpDown.Name = "numM"
         Me.MinutesUpDown.Size = New System.Drawing.Size(42, 23)
         Me.MinutesUpDown.TabIndex = 25
@@ -278,6 +280,7 @@ Partial Class frmSetup
         'HoursUpDown
         '
         Me.HoursUpDown.Location = New System.Drawing.Point(77, 103)
+        Me.HoursUpDown.Maximum = New Decimal(New Integer() {59, 0, 0, 0})
         Me.HoursUpDown.Name = "numH"
         Me.HoursUpDown.Size = New System.Drawing.Size(42, 23)
         Me.HoursUpDown.TabIndex = 24
@@ -341,4 +344,13 @@ Partial Class frmSetup
     Friend WithEvents SecondsUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents MinutesUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents HoursUpDown As System.Windows.Forms.NumericUpDown
+    Public WithEvents ActionCombo As System.Windows.Forms.ComboBox
+    Public WithEvents StopBitCombo As System.Windows.Forms.ComboBox
+    Public WithEvents PartyBitCombo As System.Windows.Forms.ComboBox
+    Public WithEvents DataBitCombo As System.Windows.Forms.ComboBox
+    Public WithEvents BaudRateCombo As System.Windows.Forms.ComboBox
+    Public WithEvents ComPortCombo As System.Windows.Forms.ComboBox
+    Public WithEvents SoundCombo As System.Windows.Forms.ComboBox
+    Public WithEvents KeyCodeLabel As System.Windows.Forms.Label
+    Public WithEvents KeyCodeTextBox As System.Windows.Forms.TextBox
 End Class

@@ -211,7 +211,7 @@ Public Class plg_K2000
         frmSetK2000.Dispose()
     End Sub
 
-    Public Function isRegistered() As Boolean
+    Public Function isRegistered() As Boolean Implements IPlugin.isRegistered
         Dim ret As Boolean = False
 
         If K2000Info.registered <> "" Then
