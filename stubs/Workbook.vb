@@ -7,12 +7,14 @@ Public Class SheetData
     Public Visible As Boolean = True
     ''' <summary>Cell contents by row and column, 1-based: a Double or a String.</summary>
     Public ReadOnly Cells As New Dictionary(Of Long, Object)
+    ''' <summary>Cell fills by the same key (Excel stand-in only; not saved).</summary>
+    Public ReadOnly Fills As New Dictionary(Of Long, Object)
 
     Public Sub New(name As String)
         Me.Name = name
     End Sub
 
-    Private Shared Function Key(row As Integer, col As Integer) As Long
+    Public Shared Function Key(row As Integer, col As Integer) As Long
         Return CLng(row) * 100000L + col
     End Function
 

@@ -1,4 +1,4 @@
-Module modGlobals
+Public Module modGlobals
 #Region "プラグイン関係"
     Public plgDevice As plg_CTLex.IPlugin = Nothing
     Public defaultDeviceName As String

@@ -56,7 +56,7 @@ Public Class MainWindowTests
 
     Private Function Cell(a1 As String) As String
         objApp.SelectSheetName(WriteSettings.sheetName)
-        Return objApp.ReadCell(a1)
+        Return If(objApp.ReadCell(a1), "")
     End Function
 
     <Fact>
@@ -216,8 +216,8 @@ Public Class MainWindowTests
         Assert.Null(plgDevice)
         Assert.False(frm.btnWrite.Enabled)
         Assert.True(frm.NewToolStripMenuItem.Enabled)
-        Assert.True(File.Exists(GetNonamePath()))
-        File.Delete(GetNonamePath())
+        Assert.True(File.Exists(modGlobals.GetNonamePath()))
+        File.Delete(modGlobals.GetNonamePath())
     End Sub
 
     <Fact>
