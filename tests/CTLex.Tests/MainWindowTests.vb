@@ -221,6 +221,28 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub TheDeviceSettingsFollowTheWorkbookWhenChangeDeviceIsSet()
+        StartNew("plg_K2000.dll")
+        DirectCast(plgDevice, Instrument.plg_K2000).K2000Info.measType = "VOLT:AC"
+        d.Answer(Sub(f)
+                     Dim o As frmOptions = DirectCast(f, frmOptions)
+                     o.chkChgDevice.Checked = True
+                     o.cmbDevice.Text = "plg_K2000.dll"
+                     o.btnOK.PerformClick()
+                 End Sub)
+        frm.SettingsToolStripMenuItem.PerformClick()
+        d.ChooseFile(frm.SaveFileDialog, book)
+        frm.SaveToolStripMenuItem.PerformClick()
+        objApp.SelectSheetName("Settings")
+        Assert.Contains("<measType>VOLT:AC</measType>", objApp.ReadCell("A2"))
+        frm.CloseToolStripMenuItem.PerformClick()
+
+        d.ChooseFile(frm.OpenFileDialog, book)
+        frm.OpenToolStripMenuItem.PerformClick()
+        Assert.Equal("VOLT:AC", DirectCast(plgDevice, Instrument.plg_K2000).K2000Info.measType)
+    End Sub
+
+    <Fact>
     Public Sub SettingsStoresEveryFieldOnOkAndNothingOnCancel()
         StartNew()
         d.Answer(Sub(f)
