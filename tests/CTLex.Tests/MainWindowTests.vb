@@ -48,6 +48,14 @@ Public Class MainWindowTests
         frm.NewToolStripMenuItem.PerformClick()
     End Sub
 
+    ''' <summary>A new workbook whose writes add the time before each row and fill a reference row at B20.</summary>
+    Private Sub StartNewWithTimeAndReference()
+        StartNew()
+        WriteSettings.timstp = enmTimeOpt.head
+        WriteSettings.outRef = True
+        WriteSettings.refCell = "B20"
+    End Sub
+
     Private Sub Write(times As Integer)
         For i As Integer = 1 To times
             frm.btnWrite.PerformClick()
@@ -90,10 +98,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub WriteFillsTheAreaCellByCellWithTimeAndReferenceRow()
-        StartNew()
-        WriteSettings.timstp = enmTimeOpt.head
-        WriteSettings.outRef = True
-        WriteSettings.refCell = "B20"
+        StartNewWithTimeAndReference()
         Write(4)
         For Each a1 As String In {"B2", "C2", "D2", "B3"}
             Assert.InRange(Double.Parse(Cell(a1), CultureInfo.InvariantCulture), 55.0, 65.0)
@@ -135,10 +140,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ClearAsksFirstAndOnYesEmptiesAreaTimeAndReference()
-        StartNew()
-        WriteSettings.timstp = enmTimeOpt.head
-        WriteSettings.outRef = True
-        WriteSettings.refCell = "B20"
+        StartNewWithTimeAndReference()
         Write(2)
         d.Press("No")
         frm.btnClear.PerformClick()

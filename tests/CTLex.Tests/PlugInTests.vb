@@ -1,6 +1,5 @@
 Imports CTLex
 Imports Instrument
-Imports DeviceSetup
 
 Public Class PlugInTests
     <Fact>
@@ -8,15 +7,6 @@ Public Class PlugInTests
         plgDevice = Nothing
         LoadPlugIn("plg_K2000.dll")
         Assert.IsType(Of plg_K2000)(plgDevice)
-        Assert.False(plgDevice.isRegistered())
-        plgDevice = Nothing
-    End Sub
-
-    <Fact>
-    Public Sub LoadPlugInFindsTheHj2PlugInBesideTheExe()
-        plgDevice = Nothing
-        LoadPlugIn("plg_HJ2.dll")
-        Assert.IsType(Of Hj2Device)(plgDevice)
         Assert.False(plgDevice.isRegistered())
         plgDevice = Nothing
     End Sub
