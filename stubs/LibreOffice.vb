@@ -25,7 +25,6 @@ End Class
 
 Public Class CalcDocument
     Private ReadOnly book As Workbook
-    Private locks As Integer
     Public Property CurrentSelection As CalcRange
 
     Public Sub New(book As Workbook)
@@ -60,12 +59,11 @@ Public Class CalcDocument
         CurrentSelection = range
     End Sub
 
+    ''' <summary>No view here to hold back from redrawing.</summary>
     Public Sub LockControllers()
-        locks += 1
     End Sub
 
     Public Sub UnLockControllers()
-        If locks > 0 Then locks -= 1
     End Sub
 End Class
 
