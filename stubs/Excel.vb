@@ -215,15 +215,15 @@ End Class
 
 ''' <summary>A cell's fill: no fill is white (16777215) with pattern none (-4142).</summary>
 Public Class Interior
-    Private colorValue As Object = 16777215
+    Private colorValue As Integer = 16777215
     Public Property Pattern As Object = -4142
 
-    ''' <summary>Setting a colour makes the pattern solid (1).</summary>
-    Public Property Color As Object
+    ''' <summary>An RGB number, red in the low byte; setting one makes the pattern solid (1).</summary>
+    Public Property Color As Integer
         Get
             Return colorValue
         End Get
-        Set(value As Object)
+        Set(value As Integer)
             colorValue = value
             Pattern = 1
         End Set

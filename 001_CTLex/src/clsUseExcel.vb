@@ -46,12 +46,19 @@ Public Class clsUseExcel
 
         Else
 
-            Me.xlBook = Me.xlBooks.Open(FilePath)
-            Me.xlSheets = xlBook.Worksheets
+            Try
+                Me.xlBook = Me.xlBooks.Open(FilePath)
+                Me.xlSheets = xlBook.Worksheets
 
-            If SheetName = "" Then Me.xlSheet = Me.xlSheets.Item(1) Else Me.xlSheet = Me.xlSheets(SheetName)
+                If SheetName = "" Then Me.xlSheet = Me.xlSheets.Item(1) Else Me.xlSheet = Me.xlSheets(SheetName)
 
-            Me.xlSheet.Activate()
+                Me.xlSheet.Activate()
+            Catch
+                ' A missing file or sheet: the hidden Excel started above is quit and released
+                ' before the error goes on to the caller.
+                Me.Close("", False)
+                Throw
+            End Try
 
         End If
 
@@ -297,7 +304,7 @@ Public Class clsUseExcel
         ElseIf len = 2 Then
             A = (alp.IndexOf(t.Substring(0, 1)) + 1) * 26
             A = A + (alp.IndexOf(t.Substring(1, 1)) + 1)
-        Else
+        ElseIf len = 3 Then
             ' Letters are read as base 26 with digits 1 to 26, e.g. "XFD" gives 24*676 + 6*26 + 4
             ' = 16384.
             A = (alp.IndexOf(t.Substring(0, 1)) + 1) * 676
@@ -305,7 +312,8 @@ Public Class clsUseExcel
             A = A + (alp.IndexOf(t.Substring(2, 1)) + 1)
         End If
 
-        arr(0) = CInt(strNum)
+        ' No digits (a column alone) gives row 0, as no letters gives column 0.
+        If strNum <> "" Then arr(0) = CInt(strNum)
         arr(1) = A
         Return arr
 
@@ -392,7 +400,8 @@ Public Class clsUseExcel
         PushInterior(r, c)
         Try
             Dim o As Object = xlSheet.Cells(r, c)
-            o.Interior.Color = col
+            ' Excel takes a colour as an RGB number, not as a .NET Color.
+            o.Interior.Color = System.Drawing.ColorTranslator.ToOle(col)
 
         Catch ex As Exception
 

@@ -17,11 +17,12 @@ Public Module modGlobals
             Return
         End If
 
-        Dim asm As System.Reflection.Assembly = _
-                System.Reflection.Assembly.LoadFrom(path)
-        Dim pluginTypeName As String = GetType(plg_CTLex.IPlugin).FullName
-
         Try
+            ' A file that is no .NET assembly throws here and is reported as incompatible below.
+            Dim asm As System.Reflection.Assembly = _
+                    System.Reflection.Assembly.LoadFrom(path)
+            Dim pluginTypeName As String = GetType(plg_CTLex.IPlugin).FullName
+
             For Each t As Type In asm.GetTypes()
                 ' The loop does not stop at the first match. Every public concrete class
                 ' implementing IPlugin is instantiated, and the last one found stays in plgDevice.
@@ -54,11 +55,14 @@ Public Module modGlobals
                 plgDevice.Term()
                 plgDevice = Nothing
                 LoadPlugIn(pname)
+                ' A plugin that could not be loaded is not reported as loaded, nor its name kept.
+                If plgDevice Is Nothing Then Return False
                 defaultDeviceName = pname
                 Return True
             End If
         Else
             LoadPlugIn(pname)
+            If plgDevice Is Nothing Then Return False
             defaultDeviceName = pname
             Return True
         End If

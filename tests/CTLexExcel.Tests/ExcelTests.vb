@@ -24,15 +24,16 @@ Public Class ExcelTests
         frm.Show()
         frm.NewToolStripMenuItem.PerformClick()
         frm.btnWrite.PerformClick()
-        Assert.Equal(Color.Yellow, Fill(2, 3).Color)
+        Dim yellow As Integer = ColorTranslator.ToOle(Color.Yellow)
+        Assert.Equal(yellow, Fill(2, 3).Color)
         frm.btnWrite.PerformClick()
         Assert.Equal({16777215, -4142}, {Fill(2, 3).Color, Fill(2, 3).Pattern})
-        Assert.Equal(Color.Yellow, Fill(2, 4).Color)
+        Assert.Equal(yellow, Fill(2, 4).Color)
 
         objApp.SelectCell(3, 2)
         frm.btnGet.PerformClick()
         Assert.Equal(-4142, Fill(2, 4).Pattern)
-        Assert.Equal(Color.Yellow, Fill(3, 2).Color)
+        Assert.Equal(yellow, Fill(3, 2).Color)
         frm.Close()
     End Sub
 
