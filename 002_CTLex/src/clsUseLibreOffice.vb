@@ -268,12 +268,14 @@ Public Class clsUseLibreOffice
             ' Example: "AB12" gives (1 * 26) + 2 = 28, returning {12, 28}.
             c1 = (arr.IndexOf(c2.Substring(0, 1)) + 1) * 26
             c1 = c1 + arr.IndexOf(c2.Substring(1, 1)) + 1
-        Else
+        ElseIf i = 3 Then
             c1 = (arr.IndexOf(c2.Substring(0, 1)) + 1) * 676
             c1 = c1 + (arr.IndexOf(c2.Substring(1, 1)) + 1) * 26
             c1 = c1 + arr.IndexOf(c2.Substring(2, 1)) + 1
         End If
-        RC(0) = CInt(num) : RC(1) = c1
+        ' No digits (a column alone) gives row 0, as no letters gives column 0.
+        If num <> "" Then RC(0) = CInt(num)
+        RC(1) = c1
         Return RC
     End Function
     '///////////////////////////////////////////////////////////
@@ -404,8 +406,8 @@ Public Class clsUseLibreOffice
     Public Function GetPositionRC(ByVal sheetname As String) As Integer()
         Dim rc(1) As Integer
         rc(0) = 0 : rc(1) = 0
-        SelectSheetName(sheetname)
-        If ActivateSheet() = False Then
+        ' An unknown sheet gives {0, 0}, not the position on the sheet picked before.
+        If SelectSheetName(sheetname) = False OrElse ActivateSheet() = False Then
             Return rc
         End If
 

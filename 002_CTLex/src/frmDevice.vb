@@ -7,6 +7,8 @@ Imports System.Windows.Forms
 Public Class frmDevice
 
     Public IsOK As Boolean = False
+    ''' <summary>The file whose driver plgDevice holds; it stays loaded from one dialog to the next.</summary>
+    Private Shared loadedName As String
 
     Private Sub frmDevice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.cmbDevice.Text = CTLexInfo.deviceName
@@ -80,9 +82,9 @@ Public Class frmDevice
             Return
         End If
         If Not plgDevice Is Nothing Then
-            ' Reloads only when the text differs from the saved name; otherwise the loaded driver
-            ' is kept.
-            If Me.cmbDevice.Text <> CTLexInfo.deviceName Then
+            ' Reloads only when the text differs from the loaded driver's name; otherwise the
+            ' loaded driver is kept.
+            If Me.cmbDevice.Text <> loadedName Then
                 plgDevice.Term()
                 plgDevice = Nothing
                 LoadPlugIn(Me.cmbDevice.Text)
@@ -90,6 +92,7 @@ Public Class frmDevice
         Else
             LoadPlugIn(Me.cmbDevice.Text)
         End If
+        loadedName = Me.cmbDevice.Text
         If plgDevice Is Nothing Then
             Me.btnSetupDevice.Enabled = False
         Else

@@ -78,10 +78,13 @@ Public Class frmOptions
     '** OKボタン押した時の処理
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
+        ' Empty or non-numeric text in a number box changes nothing and keeps the dialog open.
+        If Not (IsNumeric(Me.txtRows.Text) AndAlso IsNumeric(Me.txtCols.Text) AndAlso _
+                IsNumeric(Me.txtWait.Text) AndAlso IsNumeric(Me.txtErrValue.Text)) Then Return
+
         'セル項目
         WriteSettings.firstCell = Me.txtFirstCell.Text
-        ' CInt throws on empty or non-numeric text. Fields already assigned keep their new values
-        ' and the dialog stays open. It rounds half to even: "2.5" gives 2 and "3.5" gives 4.
+        ' CInt rounds half to even: "2.5" gives 2 and "3.5" gives 4.
         WriteSettings.rows = CInt(Me.txtRows.Text)
         WriteSettings.cols = CInt(Me.txtCols.Text)
         WriteSettings.sheetName = Me.txtSheetName.Text

@@ -71,11 +71,12 @@ Public Module modGlobals
             Exit Sub
         End If
 
-        asmTarget = Assembly.LoadFrom(sTargetFileName)
-
         Dim t As Type, i As Integer
         Dim plgIF As String = GetType(plg_CTLex.IPlugin).FullName
         Try
+            ' A file that is no .NET assembly throws here and is reported as incompatible below.
+            asmTarget = Assembly.LoadFrom(sTargetFileName)
+
             Dim types() As Type = asmTarget.GetTypes()
             For i = 0 To types.Length - 1
                 t = types(i)
@@ -107,11 +108,14 @@ Public Module modGlobals
                 plgDevice.Term()
                 plgDevice = Nothing
                 LoadPlugIn(pname)
+                ' A plug-in that could not be loaded is not reported as loaded, nor its name kept.
+                If plgDevice Is Nothing Then Return False
                 defaultDeviceName = pname
                 Return True
             End If
         Else
             LoadPlugIn(pname)
+            If plgDevice Is Nothing Then Return False
             defaultDeviceName = pname
             Return True
         End If

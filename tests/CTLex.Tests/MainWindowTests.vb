@@ -139,6 +139,27 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub APlugInThatCannotBeLoadedIsReportedAndNotUsed()
+        StartNew("plg_None.dll")
+        Assert.Equal({"プラグインが存在しません"}, d.Messages)
+        Assert.Null(plgDevice)
+        Assert.True(frm.btnWrite.Enabled)
+
+        For Each device As String In {"plg_K2000.dll", "plg_None.dll"}
+            d.Answer(Sub(f)
+                         Dim o As frmOptions = DirectCast(f, frmOptions)
+                         o.chkChgDevice.Checked = True
+                         o.cmbDevice.Text = device
+                         o.btnOK.PerformClick()
+                     End Sub)
+            frm.SettingsToolStripMenuItem.PerformClick()
+        Next
+        Assert.Null(plgDevice)
+        Assert.Equal("plg_K2000.dll", defaultDeviceName)
+        Assert.Equal(2, d.Messages.Count)
+    End Sub
+
+    <Fact>
     Public Sub ClearAsksFirstAndOnYesEmptiesAreaTimeAndReference()
         StartNewWithTimeAndReference()
         Write(2)
@@ -272,29 +293,48 @@ Public Class MainWindowTests
                  End Sub)
         frm.SettingsToolStripMenuItem.PerformClick()
         Assert.Equal(4, WriteSettings.rows)
+
+        Dim stayedOpen As Boolean
+        d.Answer(Sub(f)
+                     Dim o As frmOptions = DirectCast(f, frmOptions)
+                     o.txtRows.Text = "6" : o.txtCols.Text = ""
+                     Try
+                         o.btnOK.PerformClick()
+                     Finally
+                         stayedOpen = o.Visible
+                         o.btnCancel.PerformClick()
+                     End Try
+                 End Sub)
+        frm.SettingsToolStripMenuItem.PerformClick()
+        Assert.True(stayedOpen)
+        Assert.Equal({4, 2}, {WriteSettings.rows, WriteSettings.cols})
     End Sub
 
     <Fact>
-    Public Sub DeviceListsThePlugInsOpensTheirSetupAndWritesTheConfig()
-        Start()
+    Public Sub DeviceListsThePlugInsOpensTheSetupOfTheOneChosenAndWritesTheConfig()
+        Start("plg_HJ2.dll")
         Dim listed As String() = Nothing
-        Dim setupShown As Boolean
+        Dim setupShown As New List(Of Type)
         d.Answer(Sub(f)
                      Dim dv As frmDevice = DirectCast(f, frmDevice)
                      listed = dv.cmbDevice.Items.Cast(Of String)().ToArray()
-                     dv.cmbDevice.Text = "plg_K2000.dll"
-                     dv.btnSetupDevice.PerformClick()
+                     For Each device As String In {"plg_K2000.dll", "plg_HJ2.dll", "plg_K2000.dll"}
+                         dv.cmbDevice.Text = device
+                         dv.btnSetupDevice.PerformClick()
+                     Next
                      dv.btnOK.PerformClick()
                  End Sub)
-        d.Answer(Sub(f)
-                     setupShown = TypeOf f Is Instrument.frmSetup
-                     Dialogs.Click(f, "Cancel")
-                 End Sub)
+        For i As Integer = 1 To 3
+            d.Answer(Sub(f)
+                         setupShown.Add(f.GetType())
+                         Dialogs.Click(f, "Cancel")
+                     End Sub)
+        Next
         frm.DeviceToolStripMenuItem.PerformClick()
         Assert.Contains("plg_K2000.dll", listed)
         Assert.Contains("plg_HJ2.dll", listed)
         Assert.DoesNotContain("plg_CTLex.dll", listed)
-        Assert.True(setupShown)
+        Assert.Equal({GetType(Instrument.frmSetup), GetType(DeviceSetup.frmSetup), GetType(Instrument.frmSetup)}, setupShown)
         Using s As Stream = File.OpenRead(cfg)
             Assert.Equal("plg_K2000.dll", DirectCast(New XmlSerializer(GetType(sCTLex)).Deserialize(s), sCTLex).deviceName)
         End Using

@@ -20,4 +20,20 @@ Public Class PlugInTests
             Assert.Equal({"プラグインが存在しません"}, d.Messages)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AFileThatIsNoAssemblyLeavesNoDeviceAndSaysSo()
+        plgDevice = Nothing
+        Dim junk As String = Path.Combine(Path.GetDirectoryName(GetType(modGlobals).Assembly.Location), "plg_Junk.dll")
+        File.WriteAllText(junk, "not an assembly")
+        Try
+            Using d As New Dialogs()
+                LoadPlugIn("plg_Junk.dll")
+                Assert.Null(plgDevice)
+                Assert.Equal({"プラグインが見つかりませんでした。"}, d.Messages)
+            End Using
+        Finally
+            File.Delete(junk)
+        End Try
+    End Sub
 End Class
