@@ -142,7 +142,7 @@ Public Class Hj2Device
 
         End Try
 
-        ' Leaves wdHJ2 empty, so a waiting getData runs to its 10-second limit.
+        ' Leaves wdHJ2 empty, so a waiting getData runs to its 10-second limit and fails.
         If rcvdata = "A00" Then Exit Sub    'MODE NG
         If rcvdata <> "" Then
             Try
@@ -159,9 +159,10 @@ Public Class Hj2Device
 
         'ret値
         wdHJ2 = retvalue.ToString()
-        ' Unsolicited reply (AUTO mode or armed timer). sensing is set first so the host's getData
-        ' returns wdHJ2 without sending a command.
-        If sensing = False Then 'ポーリング閉じなければ
+        ' Unsolicited reply (AUTO mode or armed timer; in NORMAL mode only a reply that came after
+        ' getData stopped waiting). sensing is set first so the host's getData returns wdHJ2
+        ' without sending a command.
+        If sensing = False AndAlso HJ2Info.measAction <> "NORMAL" Then 'ポーリング閉じなければ
             sensing = True
             dgTrigger()
             sensing = False
@@ -394,8 +395,8 @@ Public Class Hj2Device
     End Sub
 
     ''' <summary>
-    ''' Returns -999 with isFailure True while the port is closed. In TIMER mode calls alternate:
-    ''' measure and arm, then disarm and return -999.
+    ''' Returns -999 with isFailure True while the port is closed or no reply came within 10 s. In
+    ''' TIMER mode calls alternate: measure and arm, then disarm and return -999.
     ''' </summary>
     Public Function getData(ByRef isFailure As Boolean) As Double Implements plg_CTLex.IPlugin.getData
         Dim retvalue As Double = -999  'データスケール外
@@ -434,12 +435,13 @@ Public Class Hj2Device
                         Exit Do
                     End If
                 Loop
-                retvalue = Val(wdHJ2)
+                If wdHJ2 <> "" Then retvalue = Val(wdHJ2)
             Else                                ' ポーリングワークに渡る
                 ' Reached from dgTrigger in sp_DataReceived; the reply is already stored.
                 retvalue = Val(wdHJ2)
             End If
-            isFailure = False
+            ' No reply (or a mode error, A00) within the wait is a failure.
+            isFailure = (wdHJ2 = "")
         End If
 
         If sp.IsOpen = True Then
@@ -494,7 +496,9 @@ Public Class Hj2Device
             If HJ2Info.sound = "NONE" Then
                 snd = Nothing
             Else
-                snd = New System.Media.SoundPlayer(HJ2Info.sound)
+                ' Setup keeps only the file name of a .wav beside this DLL.
+                snd = New System.Media.SoundPlayer(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(
+                    System.Reflection.Assembly.GetExecutingAssembly().Location), HJ2Info.sound))
             End If
 
         Catch ex As Exception

@@ -135,8 +135,12 @@ Public Class SerialTests
             Assert.Equal({9600, 7, 2, 1, 59, 5, 0}, {s.baudRate, s.dataBit, s.partyBit, s.stopBit, s.timer.Hours, s.timer.Minutes, s.timer.Seconds})
             Assert.False(saved.isRegistered())
             Assert.True(saved.Init())
+            ' The meter does not answer O4: after its 10 s wait the reading is a failure.
+            Dim failed As Boolean
+            Assert.Equal(-999.0, saved.getData(failed))
+            Assert.True(failed)
             saved.Term()
-            Assert.Equal({"O4", "O0"}, m.Received(2))
+            Assert.Equal({"O4", "O4", "O0"}, m.Received(3))
         End Using
     End Sub
 End Class
