@@ -110,6 +110,8 @@ Public Class plg_K2000
                 'do nothing
             End If
         Catch ex As Exception
+            ' The port is closed again, so that the next OpenComPort can set its name.
+            CloseComPort()
             Return False
         End Try
         ' Also reached when the port cannot be opened; only an exception while writing gives
@@ -144,11 +146,15 @@ Public Class plg_K2000
                     _indata = _comPort.ReadLine
                 Catch tmeo As TimeoutException
                     _indata = ""
+                Catch ioe As System.IO.IOException
+                    ' The line is gone (the device unplugged): no reading, and the port is closed
+                    ' below.
+                    Exit For
                 End Try
                 If _indata <> "" Then
                     Try
-                        ' Parsing follows the current culture's number format.
-                        dbl = Double.Parse(_indata)
+                        ' The meter sends a decimal point whatever the culture here.
+                        dbl = Double.Parse(_indata, Globalization.CultureInfo.InvariantCulture)
                         isFailure = False
                     Catch ex As Exception
                         ' Exit For below is reached only after a successful parse.

@@ -1,4 +1,5 @@
 Imports System.Diagnostics
+Imports System.Globalization
 Imports System.Threading
 Imports System.Windows.Forms
 Imports DeviceSetup
@@ -74,8 +75,17 @@ Public Class SerialTests
             Dim failed As Boolean = True
             Dim first As Double = k.getData(failed)
             Assert.False(failed)
-            Dim second As Double = k.getData(failed)
+            ' The meter answers with a decimal point whatever the culture here.
+            Dim culture As CultureInfo = Thread.CurrentThread.CurrentCulture
+            Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+            Dim second As Double
+            Try
+                second = k.getData(failed)
+            Finally
+                Thread.CurrentThread.CurrentCulture = culture
+            End Try
             Assert.False(failed)
+            Assert.InRange(second, 4.0, 6.0)
             Assert.InRange(first, 4.0, 6.0)
             Assert.NotEqual(first, second)
             k.Term()
