@@ -378,7 +378,7 @@ Public Class clsUseExcel
 
     End Sub
 
-    Public Sub PopInrerior(ByVal r As Integer, ByVal c As Integer)
+    Public Sub PopInterior(ByVal r As Integer, ByVal c As Integer)
 
         If xlInteriorOrig Is Nothing Then Return
 
@@ -396,7 +396,7 @@ Public Class clsUseExcel
 
     Public Sub SetColor(ByVal r As Integer, ByVal c As Integer, ByVal col As System.Drawing.Color)
 
-        ' Saving the old fill first lets PopInrerior undo this colour.
+        ' Saving the old fill first lets PopInterior undo this colour.
         PushInterior(r, c)
         Try
             Dim o As Object = xlSheet.Cells(r, c)

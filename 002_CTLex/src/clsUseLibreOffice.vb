@@ -350,7 +350,7 @@ Public Class clsUseLibreOffice
 
     End Sub
 
-    Public Sub PopInrerior(ByVal r As Integer, ByVal c As Integer)
+    Public Sub PopInterior(ByVal r As Integer, ByVal c As Integer)
 
     End Sub
 

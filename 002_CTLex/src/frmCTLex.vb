@@ -218,7 +218,7 @@ Public Class frmCTLex
         Dim qty As Integer = WriteSettings.count Mod WriteSettings.cols
         Dim rw As Integer = idx + ary(0)
         Dim cl As Integer = qty + ary(1)
-        objApp.PopInrerior(rw, cl)
+        objApp.PopInterior(rw, cl)
     End Sub
 
     '******************************************
