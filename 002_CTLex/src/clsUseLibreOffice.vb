@@ -47,7 +47,7 @@ Public Class clsUseLibreOffice
     ''' current Cell instance
     ''' </summary>
     ''' <remarks></remarks>
-    Dim _oC As Object = Nothing
+    Dim currentCell As Object = Nothing
 
     Public Function Open(ByVal FilePath As String, ByVal SheetName As String) As Boolean
         ' One-element array holding Nothing, passed as the load property list.
@@ -120,10 +120,10 @@ Public Class clsUseLibreOffice
     ''' OLEオートメーション オブジェクトの解放
     ''' </summary>
     ''' <param name="obj">対象オブジェクト</param>
-    ''' <param name="debugFlg">inc/decフラグ</param>
+    ''' <param name="isFinalRelease">inc/decフラグ</param>
     Private Sub ComRelease(Of T As Class)( _
         ByRef obj As T, _
-        Optional ByVal debugFlg As Boolean = False)
+        Optional ByVal isFinalRelease As Boolean = False)
 
         ' This flag is local and always False, so no message box below ever shows; set it True to
         ' trace reference counts.
@@ -139,7 +139,7 @@ Public Class clsUseLibreOffice
         Dim refCount As Integer = 0
         Try
             If Marshal.IsComObject(obj) Then
-                If debugFlg Then
+                If isFinalRelease Then
                     ' FinalReleaseComObject drops every reference this wrapper holds;
                     ' ReleaseComObject drops one and returns what is left.
                     refCount = Marshal.FinalReleaseComObject(obj)
@@ -221,7 +221,7 @@ Public Class clsUseLibreOffice
     Public Function A1ToR1(ByVal A1 As String) As Integer()
         Dim arr As String
         Dim a2 As String
-        Dim r1 As Integer, c1 As Integer, i As Integer
+        Dim c1 As Integer, i As Integer
         Dim RC(1) As Integer
         RC(0) = 0 : RC(1) = 0
 
@@ -282,13 +282,11 @@ Public Class clsUseLibreOffice
     '///  セル書込み
     '///////////////////////////////////////////////////////////
     Public Sub WriteCell(ByVal strA1 As String, ByVal dat As String)
-        Dim myRange As Object
         Try
 
             strA1.ToUpper()
-            Dim obj As Object = currentSheet.getCellRangeByName(strA1)
+            Dim myRange As Object = currentSheet.getCellRangeByName(strA1)
 
-            myRange = obj
             'myRange.setString(dat)にならない
             myRange.String = dat
         Catch ex As Exception
@@ -298,11 +296,9 @@ Public Class clsUseLibreOffice
 
 
     Public Sub WriteCell(ByVal r As Integer, ByVal c As Integer, ByVal dat As String)
-        Dim myRange As Object
         Try
             ' getCellByPosition takes column before row, both 0-based; r = 1, c = 1 is (0, 0).
-            Dim obj As Object = currentSheet.getCellByPosition(c - 1, r - 1)
-            myRange = obj
+            Dim myRange As Object = currentSheet.getCellByPosition(c - 1, r - 1)
             myRange.String = dat
         Catch ex As Exception
         End Try
@@ -312,10 +308,8 @@ Public Class clsUseLibreOffice
     '///////////////////////////////////////
 
     Public Sub WriteCell(ByVal r As Integer, ByVal c As Integer, ByVal dat As Double)
-        Dim myRange As Object
         Try
-            Dim obj As Object = currentSheet.getCellByPosition(c - 1, r - 1)
-            myRange = obj
+            Dim myRange As Object = currentSheet.getCellByPosition(c - 1, r - 1)
             ' Setting Value stores a number, unlike the String overload which stores text.
             myRange.Value = dat
         Catch ex As Exception

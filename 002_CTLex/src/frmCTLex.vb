@@ -464,7 +464,7 @@ Public Class frmCTLex
     '********************************************************
     'エクセルシートのオプション
     '********************************************************
-    Private Sub SttingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsToolStripMenuItem.Click
+    Private Sub SettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsToolStripMenuItem.Click
         Dim prv As sWriteSettings = WriteSettings
         Dim frm As New frmOptions()
 
@@ -556,9 +556,9 @@ Public Class frmCTLex
     'クリア
     '********************************************************
     Private Sub btnClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClear.Click
-        Dim rssl As DialogResult = MessageBox.Show(My.Resources.AscClearData, My.Resources.Confirmation, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+        Dim result As DialogResult = MessageBox.Show(My.Resources.AscClearData, My.Resources.Confirmation, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
-        If (rssl = DialogResult.No) Then
+        If (result = DialogResult.No) Then
             Exit Sub
         End If
 
@@ -579,9 +579,9 @@ Public Class frmCTLex
         ay = objApp.GetPositionRC(WriteSettings.sheetName)
         st = ay(0)
         ed = ay(1)
-        idx = CType(st - fst(0), Integer)
+        idx = st - fst(0)
         If (0 <= idx And idx < WriteSettings.rows) Then
-            row = CType(idx * WriteSettings.cols, Integer)
+            row = idx * WriteSettings.cols
             If Not WriteSettings.outRef Then
                 row += ed - fst(1)
             End If
@@ -648,9 +648,9 @@ Public Class frmCTLex
 
             objApp.ActivateSheet()
             idx = CInt(Int(WriteSettings.count / WriteSettings.cols))
-            row = CType(idx + fst(0), Integer)
-            qty = CType(WriteSettings.count Mod WriteSettings.cols, Integer)
-            clmn = CType(qty + fst(1), Integer)
+            row = idx + fst(0)
+            qty = WriteSettings.count Mod WriteSettings.cols
+            clmn = qty + fst(1)
 
             Dim dat As Double
             Dim isError As Boolean
@@ -713,9 +713,9 @@ Public Class frmCTLex
             'Top-Left
             fst = objApp.A1ToR1(WriteSettings.firstCell)
             idx = CInt(Int(WriteSettings.count / WriteSettings.cols))
-            row = CType(idx + fst(0), Integer)
-            qty = CType(WriteSettings.count Mod WriteSettings.cols, Integer)
-            clmn = CType(qty + fst(1), Integer)
+            row = idx + fst(0)
+            qty = WriteSettings.count Mod WriteSettings.cols
+            clmn = qty + fst(1)
 
             '色の変更
             objApp.SetColor(row, clmn, Color.Yellow)

@@ -14,13 +14,13 @@ Public Class frmOptions
     ''' Removal is by command ID, so only the Restore entry of the window menu is removed.
     ''' </summary>
     Private Shared SC_RESTORE As Integer = 61536
-    Private Shared MF_REMOVE As Integer = 0
+    Private Shared MF_BYCOMMAND As Integer = 0
     Public Sub New()
         InitializeComponent()
         ' Reading Me.Handle creates the window here. Passing 0 gets the window's own menu copy
         ' rather than resetting it.
         Dim hSysMenu As IntPtr = GetSystemMenu(Me.Handle, 0)
-        RemoveMenu(hSysMenu, SC_RESTORE, MF_REMOVE)
+        RemoveMenu(hSysMenu, SC_RESTORE, MF_BYCOMMAND)
     End Sub
 
     '** フォームロード時の処理

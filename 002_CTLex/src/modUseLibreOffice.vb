@@ -4,9 +4,9 @@ Module modUseLibreOffice
     ''' <summary>
     ''' Nothing until InitializeLibreOffice runs.
     ''' </summary>
-    Public ex As clsUseLibreOffice
+    Public UseLibreOffice As clsUseLibreOffice
     Public Sub InitializeLibreOffice()
-        ex = New clsUseLibreOffice()
+        UseLibreOffice = New clsUseLibreOffice()
     End Sub
     Public Function FilterLibreOffice() As String
         Return "ods|*.ods"
