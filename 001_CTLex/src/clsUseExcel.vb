@@ -74,8 +74,6 @@ Public Class clsUseExcel
 
         ' True here saves the workbook under FilePath; it does not cancel the save.
         If CancelSave Then
-            Dim extension As String = System.IO.Path.GetExtension(FilePath).ToLower
-
             Try
                 Me.xlBook.SaveAs(Filename:=FilePath)
             Catch ex As Exception
@@ -119,7 +117,6 @@ Public Class clsUseExcel
         If (Me.xlApp Is Nothing) Then Return
 
         xlApp.DisplayAlerts = False
-        Dim extension As String = System.IO.Path.GetExtension(FilePath).ToLower
 
         Try
             Me.xlBook.SaveAs(Filename:=FilePath)
@@ -461,11 +458,11 @@ Public Class clsUseExcel
         If ActivateSheet() = False Then Return positions
 
 
-        Dim tmp = xlSheet.Application.ActiveCell
+        Dim activeCell = xlSheet.Application.ActiveCell
 
 
-        positions(0) = tmp.Row
-        positions(1) = tmp.Column
+        positions(0) = activeCell.Row
+        positions(1) = activeCell.Column
 
         Return positions
 
