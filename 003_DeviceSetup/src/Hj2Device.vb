@@ -128,7 +128,7 @@ Public Class Hj2Device
         'データ受信時イベント
         If sp.IsOpen = False Then Exit Sub
         Dim rcvdata As String = ""
-        Dim snddata() As String
+        Dim fields() As String
         Dim retvalue As Double
 
         Try
@@ -147,9 +147,9 @@ Public Class Hj2Device
         If rcvdata <> "" Then
             Try
                 ' Only the first space-separated field is parsed: "12.5 ABC" gives 12.5.
-                snddata = rcvdata.Split(" ")
+                fields = rcvdata.Split(" ")
 
-                retvalue = Double.Parse(snddata(0))
+                retvalue = Double.Parse(fields(0))
             Catch ex As Exception
                 sensing = False
                 wdHJ2 = "-999"
@@ -602,9 +602,6 @@ Public Class Hj2Device
         Dim sdir As String
         Dim ports() As String
 
-        Dim spac As String = Space(256)
-        Dim sencd As String = Space(256)
-
         dlg.ComPortCombo.Items.Clear()
         ports = SerialPort.GetPortNames()
 
@@ -670,11 +667,11 @@ Public Class Hj2Device
                 System.Reflection.Assembly.GetExecutingAssembly().Location)
             sdir = sdir & "\HJ2Cfg.xml"
 
-            Dim writingFile As New XmlSerializer(GetType(Hj2Settings))
+            Dim binder As New XmlSerializer(GetType(Hj2Settings))
             'ファイルを開く
             Using stream As FileStream = File.Open(sdir, FileMode.Create)
                 'シリアル化し、XMLファイルに保存する
-                writingFile.Serialize(stream, HJ2Info)
+                binder.Serialize(stream, HJ2Info)
             End Using
 
         End If

@@ -330,7 +330,7 @@ Partial Class frmSetup
 
     End Sub
     Friend WithEvents ComPortLabel As System.Windows.Forms.Label
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents ActionLabel As System.Windows.Forms.Label
     Friend WithEvents CommGroup As System.Windows.Forms.GroupBox
