@@ -170,8 +170,6 @@ Public Class plg_K2000
 
     Public Sub Setup() Implements IPlugin.Setup
         Dim frmSetK2000 As New frmSetup
-        Dim temp_str As String = Space(256)
-        Dim confirm_str As String = Space(256)
 
         frmSetK2000.ComPortComboBox.Items.Clear()
         Dim lsPort() As String = SerialPort.GetPortNames
@@ -245,9 +243,7 @@ Public Class plg_K2000
 
         Dim uni_bin As Byte() = ms.ToArray()
 
-        Dim uni_string As String = System.Text.Encoding.GetEncoding("UTF-8").GetString(uni_bin)
-
-        Return uni_string
+        Return System.Text.Encoding.GetEncoding("UTF-8").GetString(uni_bin)
 
     End Function
 
